@@ -886,7 +886,7 @@ Partial Public Class frmMain
                         If SpecifyDate Then
                             ' With a range, totals come from the periods between the two dates;
                             ' otherwise the full totals are recalculated.
-                            tTime = cTask.TotalTime(StartDate, EndDate)
+                            tTime = cTask.TotalTimeBetweenDates(StartDate, EndDate)
                         Else
                             tTime = cTask.TotalTimeWithRecalc
                         End If
@@ -896,7 +896,7 @@ Partial Public Class frmMain
                         If tTime = TimeSpan.Zero Then cFile.AppendToTextFile(Filename, ",,0:00", False)
                     Next index
                     If SpecifyDate Then
-                        jTime = cJob.TotalTime(StartDate, EndDate)
+                        jTime = cJob.TotalTimeBetweenDates(StartDate, EndDate)
                     Else
                         jTime = cJob.TotalTimeWithRecalc
                     End If

@@ -1,7 +1,6 @@
 Option Explicit On
 Imports System.Reflection
-Imports LibLorbeto.Globals.modGlobals
-Imports LibLorbetoWin.Globals.modGlobals
+Imports LibSpacejockWin.Globals
 
 Friend Class frmTime
     Inherits System.Windows.Forms.Form
