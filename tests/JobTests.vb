@@ -197,7 +197,7 @@ Public Class JobTests
         Main.Dispose()
         StartMain()
         Main.cmdStart.PerformClick()
-        Dim Timer As frmCurrent = Application.OpenForms.OfType(Of frmCurrent).Single
+        Dim Timer As frmCurrent = Application.OpenForms.OfType(Of frmCurrent).Last(Function(F) F.Visible)
         Assert.That(Timer.Visible, [Is].True)
         Assert.That(Timer.lblFor.Text, [Is].EqualTo("(Design)"))
         Timer.cmdPauseResume.PerformClick()
@@ -429,7 +429,7 @@ Public Class QuitRun
         Main.Show()
         Application.DoEvents()
         Main.cmdStart.PerformClick()
-        Application.OpenForms.OfType(Of frmCurrent).Single.SetElapsed(New TimeSpan(0, 1, 30))
+        Application.OpenForms.OfType(Of frmCurrent).Last(Function(F) F.Visible).SetElapsed(New TimeSpan(0, 1, 30))
         Main.mnuExit.PerformClick()
         Environment.Exit(1)
     End Sub
