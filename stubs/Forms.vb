@@ -65,8 +65,6 @@ Namespace LibSpacejockWin
                                     End Sub
             Controls.AddRange({txtSerial, New Label With {.Text = "Serial:", .Dock = DockStyle.Top},
                                txtName, New Label With {.Text = "Name:", .Dock = DockStyle.Top}, cmdOK})
-            txtName.Text = cDecrypt.DecryptWithUnwrapW(cSettings.sGet("RegName", ""))
-            txtSerial.Text = cDecrypt.DecryptWithUnwrapW(cSettings.sGet("RegSer", ""))
         End Sub
     End Class
 

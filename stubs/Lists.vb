@@ -36,7 +36,6 @@ Namespace LibSpacejockWin
                 Result = String.Compare(TextX, TextY, StringComparison.CurrentCultureIgnoreCase)
             End If
             If Order = SortOrder.Descending Then Return -Result
-            If Order = SortOrder.None Then Return 0
             Return Result
         End Function
 
