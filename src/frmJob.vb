@@ -25,6 +25,7 @@ Friend Class frmJob
 
     'Controls closure of form using Cancel button
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
     End Sub

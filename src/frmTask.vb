@@ -33,13 +33,14 @@ Friend Class frmTask
 
     'Controls closure of form using Cancel button
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
     'Controls closure of form using Save button
     Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
-        ' Set before hiding so the caller sees OK; Cancel never sets it.
+        ' Set before hiding so the caller sees OK; Cancel sets Cancel.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub

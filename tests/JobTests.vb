@@ -64,6 +64,13 @@ Public Class JobTests
         Dim Offered As String = ""
         Dim Answers As New Dialogs
         Answers.Answer("frmJob", Sub(F)
+                                     CType(F, frmJob).txtProject.Text = "Cancelled"
+                                     Dialogs.Press(F, "Cancel")
+                                 End Sub).Run(Sub() Main.AddJobToolStripMenuItem.PerformClick())
+        Assert.That(Main.Enabled, [Is].True, "the main window works again after Cancel")
+        Assert.That(Directory.GetFiles(Data, "JOB_*").Length, [Is].EqualTo(1), "nothing saved on Cancel")
+        Answers = New Dialogs
+        Answers.Answer("frmJob", Sub(F)
                                      Dim Job As frmJob = F
                                      Offered = Job.txtID.Text
                                      Job.txtClient.Text = "Bloggs"
