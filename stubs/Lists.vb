@@ -23,8 +23,11 @@ Namespace LibSpacejockWin
                 SortColumn = Column
                 Order = SortOrder.Ascending
             End If
+            ' The list keeps its focus by position, so the focused row is focused again after.
+            Dim Focused As ListViewItem = List.FocusedItem
             List.ListViewItemSorter = Me
             List.Sort()
+            If Focused IsNot Nothing Then List.FocusedItem = Focused
         End Sub
 
         Public Function Compare(x As Object, y As Object) As Integer Implements IComparer.Compare

@@ -134,8 +134,10 @@ Public Class JobTests
         StartMain()
         Dim IDs As Func(Of String()) = Function() Rows(Main.ListJobs).Select(Function(R) R.Split("|"c)(0)).ToArray
         Assert.That(IDs(), [Is].EqualTo({"2", "9", "10"}))
+        SelectRows(Main.ListJobs, 0)
         CallHandler("ListJobs_ColumnClick", Main.ListJobs, New ColumnClickEventArgs(1))
         Assert.That(IDs(), [Is].EqualTo({"9", "10", "2"}))
+        Assert.That(Main.ListJobs.FocusedItem.Text, [Is].EqualTo("2"), "the focused job stays focused")
         CallHandler("ListJobs_ColumnClick", Main.ListJobs, New ColumnClickEventArgs(1))
         Assert.That(IDs(), [Is].EqualTo({"2", "10", "9"}))
     End Sub
