@@ -456,14 +456,14 @@ Partial Public Class frmMain
             For index = 0 To fTime.cmbJob.Items.Count - 1
                 ' The combos are preselected by matching the Description column of the job and of
                 ' the task. A missing focused row throws, and the catch below logs it.
-                If fTime.cmbJob.Items(index).ToString = ListJobs.FocusedItem.SubItems(2).Text Then
+                If fTime.cmbJob.Items(index).Title = ListJobs.FocusedItem.SubItems(2).Text Then
                     fTime.cmbJob.SelectedIndex = index
                     Exit For
                 End If
             Next index
 
             For index = 0 To fTime.cmbTask.Items.Count - 1
-                If fTime.cmbTask.Items(index).ToString = ListTasks.FocusedItem.SubItems(1).Text Then
+                If fTime.cmbTask.Items(index).Title = ListTasks.FocusedItem.SubItems(1).Text Then
                     fTime.cmbTask.SelectedIndex = index
                     Exit For
                 End If

@@ -173,10 +173,10 @@ Public MustInherit Class ProgramTest
     End Function
 
     Protected Sub SelectRows(List As ListView, ParamArray Indexes() As Integer)
+        List.FocusedItem = List.Items(Indexes.Last)
         For Each Item As ListViewItem In List.Items
             Item.Selected = Indexes.Contains(Item.Index)
         Next
-        List.FocusedItem = List.Items(Indexes.Last)
         Application.DoEvents()
     End Sub
 

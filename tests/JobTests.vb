@@ -226,9 +226,17 @@ Public Class JobTests
     <Test>
     Public Sub AddTime_RefusesZeroThenAddsThePeriod()
         MakeJob("1", "Acme", "Website", "Design")
+        MakeJob("2", "Bloggs", "Shop", "Stock", "Till")
         StartMain()
+        SelectRows(Main.ListJobs, 1)
+        SelectRows(Main.ListTasks, 1)
+        Dim Shown As String = ""
         Dim Answers As New Dialogs
-        Answers.Answer("frmTime", Sub(F) Dialogs.Press(F, "Ok"))
+        Answers.Answer("frmTime", Sub(F)
+                                      Dim Time As frmTime = F
+                                      Shown = Time.cmbJob.Text & "/" & Time.cmbTask.Text
+                                      Dialogs.Press(F, "Ok")
+                                  End Sub)
         Answers.Reply("OK")
         Answers.Answer("frmTime", Sub(F)
                                       Dim Time As frmTime = F
@@ -240,8 +248,9 @@ Public Class JobTests
         Answers.Answer("frmPick", Dialogs.Pick(#3/4/2026#))
         Answers.Answer("frmPick", Dialogs.Pick(#3/4/2026 9:15:00 AM#))
         Answers.Run(Sub() Main.AddTimeToolStripMenuItem.PerformClick())
+        Assert.That(Shown, [Is].EqualTo("Shop/Till"), "the form opens on the highlighted job and task")
         Assert.That(Answers.Messages, [Is].EqualTo({"Please enter a duration of at least one second."}))
-        Assert.That(JobFile("1"), Does.Contain("<Start>2026-03-04T09:15:00</Start>").And.Contain("<Elapsed>01:30:00</Elapsed>"))
+        Assert.That(JobFile("2"), Does.Contain("<Start>2026-03-04T09:15:00</Start>").And.Contain("<Elapsed>01:30:00</Elapsed>"))
         Assert.That(Rows(Main.ListHours), [Is].EqualTo({"04 Mar 2026 09:15:00|04 Mar 2026 10:45:00|1h 30m "}))
     End Sub
 
