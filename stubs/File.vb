@@ -38,7 +38,7 @@ Namespace LibSpacejockWin.Globals
                 Return True
             Catch ex As Exception
                 cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
-                If ShowError Then MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                If ShowError Then MsgBox(ex.Message, MsgBoxStyle.Exclamation, Application.ProductName)
                 Return False
             End Try
         End Function
@@ -98,11 +98,16 @@ Namespace LibSpacejockWin.Globals
         End Function
 
         ''' <summary>
-        ''' Opens the file with the desktop's handler for it.
+        ''' Opens the file with the desktop's handler for it; a program is started. Mono's shell
+        ''' start can't hand a document on, so on Unix xdg-open is asked for it.
         ''' </summary>
         Public Sub RunFile(FileName As String)
             Try
-                Process.Start(New ProcessStartInfo(FileName) With {.UseShellExecute = True})
+                If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not FileName.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
+                    Process.Start(New ProcessStartInfo("xdg-open", """" & FileName & """") With {.UseShellExecute = False})
+                Else
+                    Process.Start(New ProcessStartInfo(FileName) With {.UseShellExecute = True})
+                End If
             Catch ex As Exception
                 cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
             End Try

@@ -54,7 +54,7 @@ Namespace LibSpacejockWin.Globals
         Public Sub ShowErr(Message As String, Method As Reflection.MethodBase, Extra As String)
             cLog.AddAction(Message & " " & Extra, Method)
             cLog.WriteActionsToLog()
-            MsgBox(Message & If(Extra = "", "", vbCrLf & Extra), MsgBoxStyle.Exclamation)
+            MsgBox(Message & If(Extra = "", "", vbCrLf & Extra), MsgBoxStyle.Exclamation, Application.ProductName)
         End Sub
     End Class
 
