@@ -29,8 +29,8 @@ Friend Class frmTime
     End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-        ' Hide keeps the form and its fields for the caller to read.
         Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        ' Hide keeps the form and its fields for the caller to read.
         Me.Hide()
     End Sub
 
