@@ -88,6 +88,7 @@ Namespace LibSpacejockWin.Globals
 
     Public Class clsGetDate
         ''' <summary>
+        ''' The start of the first day and the last moment of the second, so the end day counts.
         ''' Leaves both dates as they were on Cancel.
         ''' </summary>
         Public Sub GetStartAndEndDate(ByRef StartDate As Date, ByRef EndDate As Date, StartCaption As String, EndCaption As String)
@@ -96,7 +97,7 @@ Namespace LibSpacejockWin.Globals
                 Dim dtpEnd As DateTimePicker = Pick.AddInput(EndCaption, New DateTimePicker)
                 If Pick.Ask() Then
                     StartDate = dtpStart.Value.Date
-                    EndDate = dtpEnd.Value.Date
+                    EndDate = dtpEnd.Value.Date.AddDays(1).AddTicks(-1)
                 End If
             End Using
         End Sub

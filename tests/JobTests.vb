@@ -318,14 +318,14 @@ Public Class JobTests
 
     <Test>
     Public Sub Export_WritesTotalsBetweenTheDates()
-        MakeJob("1", "Acme", "Website", "Design|2026-03-04 10:00|120|2026-05-01 10:00|60", "Build")
+        MakeJob("1", "Acme", "Website", "Design|2026-03-04 10:00|120|2026-04-01 10:00|30|2026-05-01 10:00|60", "Build")
         StartMain()
         Dim Csv As String = Path.Combine(Data, "out.csv")
         Dim Answers As New Dialogs
         Answers.Reply("Yes").Answer("frmPick", Dialogs.Pick(#3/1/2026#, #4/1/2026#)).Answer("frmPick", Dialogs.Pick(Csv))
         Answers.Run(Sub() Main.ExportToolStripMenuItem.PerformClick())
         Assert.That(File.ReadAllLines(Csv), [Is].EqualTo({"Client, Job, Between 01 Mar 2026 and 01 Apr 2026",
-                                                       """Acme"",""Website""", ",,Task,Time", ",,""Design"",2:00", ",,0:00", ",,,2:00"}))
+                                                       """Acme"",""Website""", ",,Task,Time", ",,""Design"",2:30", ",,0:00", ",,,2:30"}))
     End Sub
 
     <Test>
