@@ -170,8 +170,9 @@ Class clsJob
         For I = 0 To UBound(tasklist)
             If tasklist(I) <> "" Then
                 ' A limit of 2 keeps commas inside the value, e.g. "TITLE,Smith, Jones" gives
-                ' "TITLE" and "Smith, Jones".
+                ' "TITLE" and "Smith, Jones". A line with no comma gets an empty value.
                 TempName = Split(tasklist(I), ",", 2)
+                ReDim Preserve TempName(1)
 
                 Select Case UCase(Trim(TempName(0)))
                     ' The old ID is ignored; NewJobID is kept.
@@ -229,7 +230,7 @@ Class clsJob
         End If
         FileName = JobXMLFile(mvarID)
         Res = cFile.WriteTextFile(FileName, DataAsXML, False)
-        mvarDirty = False
+        If Res Then mvarDirty = False
         Save = Res
     End Function
 

@@ -74,7 +74,7 @@ Friend Class clsProject
         If InStr(1, SelectedFolder, "Job_", CompareMethod.Text) = 1 Then
             ThisJob = New clsJob
             JobID = NewJobID()
-            ThisJob.ImportTAM1Job(Path.Combine(SelectedFolder, SelectedFolder), NewJobID)
+            ThisJob.ImportTAM1Job(SelectedFolder, NewJobID)
             mvarJobs.Add(ThisJob, ThisJob.ID)
         Else
             mvarJobs.Clear()

@@ -191,10 +191,10 @@ Friend Class clsTask
                     End If
 
                     If UBound(Temp) > 4 Then
-                        ' Elapsed is a property passed ByRef, so a failed parse writes back
-                        ' TimeSpan.Zero.
-                        If TimeSpan.TryParse(Temp(5), ThisLogItem.Elapsed) Then
-
+                        ' A field that does not parse leaves end minus start.
+                        Dim ThisElapsed As TimeSpan
+                        If TimeSpan.TryParse(Temp(5), ThisElapsed) Then
+                            ThisLogItem.Elapsed = ThisElapsed
                         Else
                             cLog.AddAction("Error reading data from " & HoursFileName)
                         End If

@@ -93,7 +93,6 @@ Friend Class frmCurrent
             RaiseEvent TaskResumed()
         Else
             PauseTimer()
-            RaiseEvent TaskPaused(mvarElapsed)
         End If
     End Sub
 

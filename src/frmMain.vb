@@ -519,7 +519,7 @@ Partial Public Class frmMain
     End Function
 
     Private Function CurrentElapsed() As TimeSpan
-        Return ConvToDateTime(ListHours.FocusedItem.Text).Subtract(ConvToDateTime(ListHours.FocusedItem.SubItems(1).Text))
+        Return ConvToDateTime(ListHours.FocusedItem.SubItems(1).Text).Subtract(ConvToDateTime(ListHours.FocusedItem.Text))
     End Function
 
 
@@ -562,7 +562,7 @@ Partial Public Class frmMain
                     cJob.Delete()
                     cProject.cJobs.Remove(JobID)
                     cJob.SetID(Trim(eJob.txtID.Text))
-                    cProject.cJobs.Add(cJob, eJob.txtID.Text, Nothing, Nothing)
+                    cProject.cJobs.Add(cJob, Trim(eJob.txtID.Text), Nothing, Nothing)
                 End If
 
                 cJob.Title = eJob.txtProject.Text

@@ -94,7 +94,7 @@ Public Class RuleTests
     End Sub
 
     <Test>
-    Public Sub Job_SaveGivesAnIDlessJobTheNextFreeIDAndDeleteErasesIt()
+    Public Sub Job_SaveGivesAnIDlessJobTheNextFreeIDDeleteErasesItAndAFailedSaveKeepsItChanged()
         MakeJob("4", "Acme", "Website")
         cProject.LoadAllJobs(Data)
         Dim Job As New clsJob
@@ -104,6 +104,10 @@ Public Class RuleTests
         Assert.That(JobFile("5"), Does.Contain("<Title>No ID</Title>"))
         Assert.That(Job.Delete(), [Is].True)
         Assert.That(File.Exists(Path.Combine(Data, "JOB_5_data.xml")), [Is].False)
+        Directory.CreateDirectory(Path.Combine(Data, "JOB_5_data.xml"))
+        Job.Title = "Blocked"
+        Assert.That(Job.Save(), [Is].False)
+        Assert.That(Job.Dirty, [Is].True)
     End Sub
 
     <Test>
@@ -140,21 +144,24 @@ Public Class RuleTests
     End Sub
 
     <Test>
-    Public Sub ImportTAM1_ReadsEveryJobFolderWithStaffAndElapsedFields()
+    Public Sub ImportTAM1_ReadsEveryJobFolderOrOneByNameWithStaffAndElapsedFields()
         Dim Old As String = NewFolder()
         For Each Name As String In {"Job_a", "Job_b", "Other"}
             Dim Folder As String = Path.Combine(Old, Name)
             Directory.CreateDirectory(Folder)
             File.WriteAllText(Path.Combine(Folder, "master.txt"), "TITLE," & Name & vbCrLf)
             File.WriteAllText(Path.Combine(Folder, "TASK_1.txt"), "TASK,7" & vbCrLf & "TITLE,Work, more" & vbCrLf)
-            File.WriteAllText(Path.Combine(Folder, "Hours_000007.txt"), "1,1,2024-01-02 09:00,2024-01-02 10:00,S1,00:20:00" & vbCrLf & "1,1,2024-01-03 09:00,2024-01-03 09:30" & vbCrLf)
+            File.WriteAllText(Path.Combine(Folder, "Hours_000007.txt"), "1,1,2024-01-02 09:00,2024-01-02 10:00,S1,00:20:00" & vbCrLf & "1,1,2024-01-03 09:00,2024-01-03 09:30" & vbCrLf & "1,1,2024-01-04 09:00,2024-01-04 09:10,S2,bad" & vbCrLf)
         Next
         cProject.ImportTAM1Project(Old)
         Assert.That(cProject.cJobs.Cast(Of clsJob).Select(Function(J) J.ID & ":" & J.Title), [Is].EqualTo({"1:Job_a", "2:Job_b"}))
         Dim Task As clsTask = cProject.cJobByID("2").cTaskByIndex(1)
         Assert.That(Task.Title, [Is].EqualTo("Work, more"))
-        Assert.That(Task.cTimes.Cast(Of clsTime).Select(Function(T) T.StaffID & " " & T.Elapsed.ToString), [Is].EqualTo({"S1 00:20:00", " 00:30:00"}))
+        Assert.That(Task.cTimes.Cast(Of clsTime).Select(Function(T) T.StaffID & " " & T.Elapsed.ToString), [Is].EqualTo({"S1 00:20:00", " 00:30:00", "S2 00:10:00"}))
         Assert.That(JobFile("2"), Does.Contain("<Elapsed>00:20:00</Elapsed>"))
+        Directory.SetCurrentDirectory(Old)
+        cProject.ImportTAM1Project("Job_a")
+        Assert.That(cProject.cJobByID("3").cTaskByIndex(1).Title, [Is].EqualTo("Work, more"))
     End Sub
 
     <Test>
@@ -178,10 +185,12 @@ Public Class RuleTests
             AddHandler Timer.TaskStopped, Sub(E) Heard.Add("stopped " & E.ToString)
             Timer.StartTimer("1", "1")
             Timer.SetElapsed(TimeSpan.FromSeconds(5))
+            Dialogs.ClickOn(Timer.cmdPauseResume)
+            Dialogs.ClickOn(Timer.cmdPauseResume)
             Timer.PauseTimer()
             Timer.StopTimer()
         End Using
-        Assert.That(Heard, [Is].EqualTo({"paused 00:00:05", "resumed", "stopped 00:00:05"}))
+        Assert.That(Heard, [Is].EqualTo({"paused 00:00:05", "resumed", "paused 00:00:05", "resumed", "stopped 00:00:05"}))
     End Sub
 
     <Test>
