@@ -723,7 +723,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub EditSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuEditJob.Click
+    Private Sub mnuEditJob_Click(sender As Object, e As EventArgs) Handles mnuEditJob.Click
         EditSelectedJob()
     End Sub
 
@@ -735,7 +735,7 @@ Partial Public Class frmMain
         AddNewTask()
     End Sub
 
-    Private Sub EditSelectedToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles mnuEditTask.Click
+    Private Sub mnuEditTask_Click(sender As Object, e As EventArgs) Handles mnuEditTask.Click
         If ListTasks.FocusedItem Is Nothing Then
             MsgBox("Please select a task first")
             Exit Sub
@@ -747,7 +747,7 @@ Partial Public Class frmMain
         AddNewTime()
     End Sub
 
-    Private Sub EditSelectedToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles EditSelectedTimeToolStripMenuItem2.Click
+    Private Sub EditSelectedTimeToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles EditSelectedTimeToolStripMenuItem2.Click
         cLog.AddAction("Entered Edit Time menu")
 
         If ListJobs.FocusedItem Is Nothing Then
@@ -801,7 +801,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub DeleteSelectedToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles DeleteSelectedTimesToolStripMenuItem2.Click
+    Private Sub DeleteSelectedTimesToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles DeleteSelectedTimesToolStripMenuItem2.Click
         If ListHours.FocusedItem Is Nothing Then
             MsgBox("Please select a time first")
             Exit Sub
@@ -909,7 +909,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Timer3_Tick(eventSender As Object, eventArgs As EventArgs) Handles TimerUpdate.Tick
+    Private Sub TimerUpdate_Tick(eventSender As Object, eventArgs As EventArgs) Handles TimerUpdate.Tick
         ' The timer is disabled first, so the update check runs at most once per session.
         TimerUpdate.Enabled = False
         If Updater.NoAutoCheck Then Exit Sub
@@ -986,7 +986,7 @@ Partial Public Class frmMain
         cmdStart.Text = "Pause"
     End Sub
 
-    Private Sub AppendSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuAggregateTimes.Click
+    Private Sub mnuAggregateTimes_Click(sender As Object, e As EventArgs) Handles mnuAggregateTimes.Click
         If ListHours.SelectedItems.Count <= 1 Then
             MsgBox("You must select at least two items")
             Exit Sub
@@ -1059,7 +1059,7 @@ Partial Public Class frmMain
         DisplayProject(True)
     End Sub
 
-    Private Sub DeleteSelectedToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuDeleteSelectedJob.Click
+    Private Sub mnuDeleteSelectedJob_Click(sender As Object, e As EventArgs) Handles mnuDeleteSelectedJob.Click
         If MsgBox("Are you sure you want to delete the selected job(s)?", vbYesNo) <> vbYes Then Exit Sub
         Dim index As Integer
         Dim JobID As String
@@ -1076,7 +1076,7 @@ Partial Public Class frmMain
         DisplayProject(True)
     End Sub
 
-    Private Sub DeleteSelectedToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles mnuDeleteSelected.Click
+    Private Sub mnuDeleteSelected_Click(sender As Object, e As EventArgs) Handles mnuDeleteSelected.Click
         If MsgBox("Are you sure you want to delete the selected task(s)?", vbYesNo) <> vbYes Then Exit Sub
 
         Dim JobID As String = CurrentJobID()
@@ -1102,7 +1102,7 @@ Partial Public Class frmMain
         DisplayProject(True)
     End Sub
 
-    Private Sub JobToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuPrintJob.Click
+    Private Sub mnuPrintJob_Click(sender As Object, e As EventArgs) Handles mnuPrintJob.Click
         PrintJob(WithTimes:=False)
     End Sub
 

@@ -28,11 +28,11 @@ Public Class frmSettings
         Me.Close()
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles txtPath.TextChanged
+    Private Sub txtPath_TextChanged(sender As Object, e As EventArgs) Handles txtPath.TextChanged
     End Sub
 
 
-    Private Sub Dialog1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         txtPath.Text = DATAPATH
         cmbTimeFormat.Items.Clear()
         Dim idx As Integer

@@ -391,10 +391,10 @@ Public Class JobTests
         File.WriteAllText(Path.Combine(Source, "TrackAMinute2Details.txt"), "Faster timing")
         File.WriteAllText(Path.Combine(Source, "TrackAMinute2Upd.exe"), "installer")
         StartMain("UpdateSource=" & Source)
-        CallHandler("Timer3_Tick", Main.TimerUpdate, EventArgs.Empty)
+        CallHandler("TimerUpdate_Tick", Main.TimerUpdate, EventArgs.Empty)
         Assert.That(Main.tssStatus.Text, [Is].EqualTo("Track a Minute 99.1 is available. Click here for details."))
         Main.tssStatus.Text = ""
-        CallHandler("Timer3_Tick", Main.TimerUpdate, EventArgs.Empty)
+        CallHandler("TimerUpdate_Tick", Main.TimerUpdate, EventArgs.Empty)
         Assert.That(Main.tssStatus.Text, [Is].Empty, "checked by itself at most once a week")
         Dim Details As String = ""
         Dim Answers As New Dialogs
