@@ -33,16 +33,16 @@ Class clsJob
     ''' anything needs saving.
     ''' </summary>
     Public Function AnyTasksDirty() As Boolean
-        Dim ACT As clsTask
+        Dim ThisTask As clsTask
         Dim Res As Boolean
 
         Res = False
-        For Each ACT In mvarTasks
-            If (ACT.Dirty) Or (ACT.AnyTimesDirty) Then
+        For Each ThisTask In mvarTasks
+            If (ThisTask.Dirty) Or (ThisTask.AnyTimesDirty) Then
                 Res = True
                 Exit For
             End If
-        Next ACT
+        Next ThisTask
         Return Res
     End Function
 
@@ -146,12 +146,11 @@ Class clsJob
     Public Sub ImportTAM1Job(ByVal JobFolder As String, ByVal NewJobID As String)
         Dim MasterFileName As String
         Dim Master As String = ""
-        Dim tasklist() As String
-        Dim TempName() As String
+        Dim MasterLines() As String
+        Dim ThisFields() As String
         Dim TaskFiles As clsCollection(Of String)
         Dim I As Short
         Dim NewTaskNum As Integer
-        Dim TaskName As String
         Dim NewTask As clsTask
 
         ' The old collection is emptied and then replaced, so references to it held elsewhere see
@@ -166,21 +165,21 @@ Class clsJob
         Client = ""
 
         cFile.ReadTextFile(MasterFileName, Master)
-        tasklist = Split(Master, vbCrLf)
-        For I = 0 To UBound(tasklist)
-            If tasklist(I) <> "" Then
+        MasterLines = Split(Master, vbCrLf)
+        For I = 0 To UBound(MasterLines)
+            If MasterLines(I) <> "" Then
                 ' A limit of 2 keeps commas inside the value, e.g. "TITLE,Smith, Jones" gives
                 ' "TITLE" and "Smith, Jones". A line with no comma gets an empty value.
-                TempName = Split(tasklist(I), ",", 2)
-                ReDim Preserve TempName(1)
+                ThisFields = Split(MasterLines(I), ",", 2)
+                ReDim Preserve ThisFields(1)
 
-                Select Case UCase(Trim(TempName(0)))
+                Select Case UCase(Trim(ThisFields(0)))
                     ' The old ID is ignored; NewJobID is kept.
                     Case "ID"
                     Case "TITLE"
-                        Title = Trim(TempName(1))
+                        Title = Trim(ThisFields(1))
                     Case "CLIENT"
-                        Client = Trim(TempName(1))
+                        Client = Trim(ThisFields(1))
                 End Select
             End If
         Next I
@@ -195,8 +194,6 @@ Class clsJob
             ' case-insensitively.
             If InStr(1, TaskFiles.Item(I), "TASK_", CompareMethod.Text) = 1 Then
                 ' OK, this is actually a task file
-                TaskName = Replace(TaskFiles.Item(I), "TASK_", "", 1, -1, CompareMethod.Text)
-                TaskName = cFile.FileWithoutExt(TaskName)
                 ' Called after each Add, so imported tasks get increasing IDs that are not already
                 ' in use.
                 NewTaskNum = CInt(NewTaskID())
@@ -211,13 +208,13 @@ Class clsJob
     End Sub
 
     Public Sub RecalcTotalTime()
-        Dim ACT As clsTask
+        Dim ThisTask As clsTask
 
         TotalTime = TimeSpan.Zero
-        For Each ACT In mvarTasks
-            ACT.RecalcTotalTime()
-            TotalTime = TotalTime.Add(ACT.TotalTime)
-        Next ACT
+        For Each ThisTask In mvarTasks
+            ThisTask.RecalcTotalTime()
+            TotalTime = TotalTime.Add(ThisTask.TotalTime)
+        Next ThisTask
     End Sub
 
     Public Function Save() As Boolean
@@ -299,7 +296,7 @@ DataAsXML_error:
 
             Dim TaskArray(1) As String
             Dim I, MaxID As Integer
-            Dim ACT As clsTask
+            Dim ThisTask As clsTask
 
             Res = True
             ' The JOB section is extracted before Clear, so empty or malformed input leaves a
@@ -322,11 +319,11 @@ DataAsXML_error:
             For I = 0 To UBound(TaskArray)
                 ' Array entries without a <TASK> tag, such as trailing text, are skipped.
                 If InStr(1, TaskArray(I), "<TASK>", CompareMethod.Text) > 0 Then
-                    ACT = New clsTask
-                    ACT.CreateFromXML(TaskArray(I))
+                    ThisTask = New clsTask
+                    ThisTask.CreateFromXML(TaskArray(I))
                     MaxID = MaxID + 1
-                    ACT.SetID(CStr(MaxID))
-                    mvarTasks.Add(ACT, ACT.ID)
+                    ThisTask.SetID(CStr(MaxID))
+                    mvarTasks.Add(ThisTask, ThisTask.ID)
                 End If
             Next I
             RecalcTotalTime()
@@ -359,11 +356,11 @@ DataAsXML_error:
         ThisTaskID = CStr(0)
         Try
 
-            For Each ACT As clsTask In mvarTasks
-                If ACT.ID > ThisTaskID Then
-                    ThisTaskID = ACT.ID
+            For Each ThisTask As clsTask In mvarTasks
+                If ThisTask.ID > ThisTaskID Then
+                    ThisTaskID = ThisTask.ID
                 End If
-            Next ACT
+            Next ThisTask
             ThisTaskID = CStr(CDbl(ThisTaskID) + 1)
             ' Keys are built with CStr of an integer, the same form used when tasks are added.
             Do While mvarTasks.Contains(CStr(CInt(ThisTaskID)))

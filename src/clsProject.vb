@@ -62,19 +62,18 @@ Friend Class clsProject
 
     Public Sub ImportTAM1Project(SelectedFolder As String)
 
-        Dim JobText As String
         Dim JobID As String
 
         cLog.AddAction("Loading project")
 
-        Dim ThisJob As New clsJob
+        Dim ThisJob As clsJob
 
         ' A name starting with Job_ is imported as one job and added to the jobs already loaded;
         ' anything else clears the list and imports every Job_ subfolder.
         If InStr(1, SelectedFolder, "Job_", CompareMethod.Text) = 1 Then
             ThisJob = New clsJob
             JobID = NewJobID()
-            ThisJob.ImportTAM1Job(SelectedFolder, NewJobID)
+            ThisJob.ImportTAM1Job(SelectedFolder, JobID)
             mvarJobs.Add(ThisJob, ThisJob.ID)
         Else
             mvarJobs.Clear()
@@ -85,7 +84,7 @@ Friend Class clsProject
                 If InStr(1, cAllFolders(i), "Job_", CompareMethod.Text) = 1 Then
                     ThisJob = New clsJob
                     JobID = NewJobID()
-                    ThisJob.ImportTAM1Job(Path.Combine(SelectedFolder, cAllFolders(i)), NewJobID)
+                    ThisJob.ImportTAM1Job(Path.Combine(SelectedFolder, cAllFolders(i)), JobID)
                     ThisJob.Save()
                     mvarJobs.Add(ThisJob, ThisJob.ID)
                 End If
@@ -108,7 +107,6 @@ Friend Class clsProject
         Dim ThisJob As clsJob
         Dim JobText As String
         Dim cAllFiles As LibSpacejock.clsCollection(Of String)
-        Dim ErrMessage As String
 
         LoadAllJobs = True
 

@@ -130,7 +130,6 @@ Friend Class clsTask
     ''' </summary>
     Public Sub ImportTAM1(ThisJobID As String, ThisTaskID As String, TaskFilename As String)
 
-        Dim ThisLine As String
         Dim ThisLogItem As clsTime
         Dim TaskText As String
         Dim HoursFileName As String
@@ -138,7 +137,7 @@ Friend Class clsTask
         Dim Temp() As String
         Dim i As Int16
         Dim KeyWord As String
-        Dim ThisTask As Long
+        Dim TaskNum As Long
 
         Try
 
@@ -161,15 +160,15 @@ Friend Class clsTask
                         Case "TITLE"
                             Title = ThisFields(1)
                         Case "TASK"
-                            ThisTask = CLng(ThisFields(1))
+                            TaskNum = CLng(ThisFields(1))
                     End Select
                 End If
             Next
 
             ' The TASK number is padded to six digits, so 42 gives TaskDet_000042.txt and
             ' Hours_000042.txt; with no TASK line it is 0.
-            cFile.ReadTextFile(Path.Combine(PathOnly, "TaskDet_" & Format(ThisTask, "000000") & ".txt"), Details)
-            HoursFileName = Path.Combine(PathOnly, "Hours_" & Format(ThisTask, "000000") & ".txt")
+            cFile.ReadTextFile(Path.Combine(PathOnly, "TaskDet_" & Format(TaskNum, "000000") & ".txt"), Details)
+            HoursFileName = Path.Combine(PathOnly, "Hours_" & Format(TaskNum, "000000") & ".txt")
             cFile.ReadTextFile(HoursFileName, TaskText)
             ThisLines = Strings.Split(TaskText, vbNewLine)
 
@@ -319,7 +318,6 @@ Friend Class clsTask
 
         DataAsXML = ""
 
-        Dim SingleTask As String
         Dim TimesLoop As Int16
         Dim TempText As String
 
@@ -344,8 +342,7 @@ Friend Class clsTask
         DataAsXML = DataAsXML & vbTab & vbTab & vbTab & "</TIMES>" & vbNewLine
 
 
-        SingleTask = SingleTask & vbTab & vbTab & "</TASK>" & vbNewLine
-        DataAsXML &= SingleTask
+        DataAsXML &= vbTab & vbTab & "</TASK>" & vbNewLine
 
         Exit Function
 
@@ -363,7 +360,6 @@ ErrorHandler:
 
         Dim TempTime As clsTime
         Dim TimeCount As Integer
-        Dim Temp As String
 
         Try
             XMLData = cXML.ExtractBetweenTags(XMLData, "<TASK>", "</TASK>")

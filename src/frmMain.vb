@@ -311,7 +311,7 @@ Partial Public Class frmMain
     Private Sub FillHoursList(JobID As String, TaskID As String)
         Try
             Dim lItem As ListViewItem
-            Dim cTime As New clsTime
+            Dim cTime As clsTime
             Dim index As Short
             Dim ts As TimeSpan
 
