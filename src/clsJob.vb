@@ -102,7 +102,7 @@ Class clsJob
             Dim I As Integer
             TotalTimeBetweenDates = TimeSpan.Zero
             For I = 1 To cTasks.Count
-                TotalTimeBetweenDates = TotalTimeBetweenDates + cTaskByIndex(CShort(I))(FirstDate, LastDate)
+                TotalTimeBetweenDates = TotalTimeBetweenDates + cTaskByIndex(I)(FirstDate, LastDate)
             Next I
         End Get
     End Property
@@ -353,7 +353,7 @@ DataAsXML_error:
 
         Dim ThisTaskID As String
 
-        ThisTaskID = CStr(0)
+        ThisTaskID = "0"
         Try
 
             For Each ThisTask As clsTask In mvarTasks

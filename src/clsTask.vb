@@ -404,7 +404,7 @@ ErrorHandler:
 
     Public Sub Clear()
         mvarDetails = ""
-        mvarID = CStr(-1)
+        mvarID = "-1"
         mvarTimes.Clear()
         mvarTitle = ""
         mvarDirty = False

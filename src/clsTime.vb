@@ -132,11 +132,11 @@ ErrorHandler:
 
     Public Sub Clear()
         ' -1 marks an unset ID; the start is set to OLE Automation day zero.
-        mvarJobID = CStr(-1)
-        mvarTaskID = CStr(-1)
+        mvarJobID = "-1"
+        mvarTaskID = "-1"
         mvarElapsed = TimeSpan.Zero
-        mvarID = CStr(-1)
-        mvarStaffID = CStr(-1)
+        mvarID = "-1"
+        mvarStaffID = "-1"
         mvarStartTime = DateTime.FromOADate(0)
         mvarDirty = False
     End Sub

@@ -17,8 +17,8 @@ Partial Public Class frmMain
     Private TimerStart As Date
     Private TimerTaskID As String
     Private TimerJobID As String
-    Private lvwTaskSorter As New LibSpacejockWin.clsListViewSort
-    Private lvwJobSorter As New LibSpacejockWin.clsListViewSort
+    Private LVWTaskSorter As New LibSpacejockWin.clsListViewSort
+    Private LVWJobSorter As New LibSpacejockWin.clsListViewSort
     ''' <summary>
     ''' One fCurrent is made with the form and reused for every timing session. Its events drive the
     ''' pause, resume and stop handlers below.
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                 ListJobs.FocusedItem.Selected = True
                 ' Tasks are refilled here only when the caller asks for it.
                 If ForceTaskRefresh Then
-                    FillTaskList((LastItem))
+                    FillTaskList(LastItem)
                 End If
             Else
                 ListTasks.Items.Clear()
@@ -289,7 +289,7 @@ Partial Public Class frmMain
             LVWTaskSorter.Order = SortOrder.Ascending
             ListTasks.Sort()
             If ListTasks.Items.Count > 0 Then
-                If Not ListTasks.Items.ContainsKey((LastItem)) Then
+                If Not ListTasks.Items.ContainsKey(LastItem) Then
                     LastItem = ListTasks.Items(0).Name
                 End If
                 ListTasks.FocusedItem = ListTasks.Items(LastItem)
@@ -338,7 +338,7 @@ Partial Public Class frmMain
                     ' previous row: at index 3, row 2 is checked against row 1. If this period
                     ' starts before the previous one ended, the previous row turns red to show the
                     ' overlap.
-                    If CDate(lItem.Text) < ConvToDateTime((ListHours.Items((index - 2)).SubItems(1).Text)) Then ListHours.Items((index - 2)).SubItems(0).ForeColor = Color.Red
+                    If CDate(lItem.Text) < ConvToDateTime(ListHours.Items(index - 2).SubItems(1).Text) Then ListHours.Items(index - 2).SubItems(0).ForeColor = Color.Red
                 End If
             Next index
             If ListHours.Items.Count > 0 Then
@@ -481,7 +481,7 @@ Partial Public Class frmMain
                 fTime.cmbJob.Enabled = False
                 fTime.cmbTask.Enabled = False
                 fTime.lblStartDate.Text = cDateSubs.ShortFormatDate(Stime)
-                fTime.lblStartTime.Text = Format(TimeValue(Stime), "HH:mm:ss")
+                fTime.lblStartTime.Text = Format(Stime, "HH:mm:ss")
                 ' Elapsed is split into its parts, e.g. 1 day 2:03:04 fills in 1, 2, 3 and 4.
                 fTime.txtDays.Text = Elapsed.Days
                 fTime.txtHours.Text = Elapsed.Hours
@@ -686,7 +686,7 @@ Partial Public Class frmMain
 
             ListHours.FocusedItem = Nothing
 
-            FillHoursList((ListJobs.FocusedItem.Name), ListTasks.FocusedItem.Name)
+            FillHoursList(ListJobs.FocusedItem.Name, ListTasks.FocusedItem.Name)
         Catch
         End Try
     End Sub
@@ -697,7 +697,7 @@ Partial Public Class frmMain
 
             ListTasks.FocusedItem = Nothing
 
-            FillTaskList((ListJobs.FocusedItem.Name))
+            FillTaskList(ListJobs.FocusedItem.Name)
         Catch
         End Try
     End Sub
@@ -789,8 +789,8 @@ Partial Public Class frmMain
             Dim cTask As clsTask = cProject.cJobByID(CurrentJobID).cTaskByID(CurrentTaskID)
             ' Each selected period is deleted on its own before the single replacement is added.
             For index = 0 To ListHours.SelectedItems.Count - 1
-                Stime = ConvToDateTime((ListHours.SelectedItems(index).Text))
-                Etime = ConvToDateTime((ListHours.SelectedItems(index).SubItems(1).Text))
+                Stime = ConvToDateTime(ListHours.SelectedItems(index).Text)
+                Etime = ConvToDateTime(ListHours.SelectedItems(index).SubItems(1).Text)
                 cTask.DeleteTime(Stime, Etime.Subtract(Stime))
             Next index
             cTask.AddTime(FirstStart, LastEnd.Subtract(FirstStart))
@@ -1004,9 +1004,9 @@ Partial Public Class frmMain
                 Dim StartOfFirst As Date
                 Dim cTask As clsTask = cProject.cJobByID(CurrentJobID).cTaskByID(CurrentTaskID)
                 For index = 0 To ListHours.SelectedItems.Count - 1
-                    Stime = ConvToDateTime((ListHours.SelectedItems(index).Text))
-                    If index = 0 Then StartOfFirst = CDate(Stime)
-                    Etime = ConvToDateTime((ListHours.SelectedItems(index).SubItems(1).Text))
+                    Stime = ConvToDateTime(ListHours.SelectedItems(index).Text)
+                    If index = 0 Then StartOfFirst = Stime
+                    Etime = ConvToDateTime(ListHours.SelectedItems(index).SubItems(1).Text)
                     ElapsedTotal = ElapsedTotal.Add(Etime.Subtract(Stime))
                     cTask.DeleteTime(Stime, Etime.Subtract(Stime))
                 Next index

@@ -25,7 +25,7 @@ Friend Class frmTime
 
     Private Sub cmbJob_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbJob.SelectedIndexChanged
         If SuppressChange Then Exit Sub
-        FillTasks(cmbJob.SelectedItem.id)
+        FillTasks(cmbJob.SelectedItem.ID)
     End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click

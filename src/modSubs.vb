@@ -8,13 +8,13 @@ Module modSubs
         x = InStrRev(strTitle, "[")
         ' A title with no bracket yields "0" rather than an empty string.
         If x = 0 Then
-            Return CStr(0)
+            Return "0"
         End If
 
         strID = Mid(strTitle, x + 1)
         ' Mid is 1-based, so x + 1 starts just past the bracket; TrimEnd removes every trailing
         ' "]".
-        strID = strID.TrimEnd(CChar("]"))
+        strID = strID.TrimEnd("]"c)
         Return strID
     End Function
 
