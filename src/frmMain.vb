@@ -92,11 +92,11 @@ Partial Public Class frmMain
                     ' InStr returning 1 means the name starts with JOB_, compared without case.
                     ' Only these XML files, the settings file and the current log are backed up.
                     If InStr(Allfiles(i), "JOB_", CompareMethod.Text) = 1 Then
-                        Filelist.Add(IO.Path.Combine(DATAPATH, Allfiles(i)), "", Nothing, Nothing)
+                        Filelist.Add(IO.Path.Combine(DATAPATH, Allfiles(i)))
                     End If
                 Next
-                Filelist.Add(SETTINGS_FILE, "", Nothing, Nothing)
-                Filelist.Add(cLog.CurrentLogFilename, "", Nothing, Nothing)
+                Filelist.Add(SETTINGS_FILE)
+                Filelist.Add(cLog.CurrentLogFilename)
                 ' The name carries only the abbreviated day name, so at most seven backups exist
                 ' and each is overwritten on the same weekday a week later, e.g.
                 ' Backup_Mon_TAM2.zip.
@@ -428,7 +428,7 @@ Partial Public Class frmMain
                 cTask.Title = Tframe.txtTitle.Text
                 cTask.Details = Tframe.txtDetails.Text
 
-                cProject.cJobByID(JobID).cTasks.Add(cTask, cTask.ID, Nothing, Nothing)
+                cProject.cJobByID(JobID).cTasks.Add(cTask, cTask.ID)
                 cProject.cJobByID(JobID).Save()
                 DisplayProject(True)
             End If
@@ -562,7 +562,7 @@ Partial Public Class frmMain
                     cJob.Delete()
                     cProject.cJobs.Remove(JobID)
                     cJob.SetID(Trim(eJob.txtID.Text))
-                    cProject.cJobs.Add(cJob, Trim(eJob.txtID.Text), Nothing, Nothing)
+                    cProject.cJobs.Add(cJob, Trim(eJob.txtID.Text))
                 End If
 
                 cJob.Title = eJob.txtProject.Text
@@ -714,7 +714,7 @@ Partial Public Class frmMain
                 cJob.Details = eJob.txtDetails.Text
                 cJob.Client = eJob.txtClient.Text
                 cJob.Save()
-                cProject.cJobs.Add(cJob, cJob.ID, Nothing, Nothing)
+                cProject.cJobs.Add(cJob, cJob.ID)
                 DisplayProject(False)
             End If
 

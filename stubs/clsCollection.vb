@@ -7,11 +7,8 @@ Namespace LibSpacejock
 
         Private ReadOnly mvarItems As New Collection
 
-        ''' <summary>
-        ''' An empty key adds the item without one.
-        ''' </summary>
-        Public Sub Add(Item As T, Optional Key As String = "", Optional Before As Object = Nothing, Optional After As Object = Nothing)
-            mvarItems.Add(Item, If(Key = "", Nothing, Key), Before, After)
+        Public Sub Add(Item As T)
+            mvarItems.Add(Item)
         End Sub
 
         Default Public ReadOnly Property Item(Index As Integer) As T
